@@ -1,0 +1,27 @@
+Public Partial Class BaseForm
+    Inherits System.Windows.Forms.Form
+
+    Public Shared Sub Main()
+        Application.Run(My.Forms.BaseForm)
+    End Sub
+
+    Private Sub BaseForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' A missing or unwritable registry key also skips the Scan2Key launch; errors are ignored
+        ' so login still opens.
+        Try
+            Dim r As Microsoft.Win32.RegistryKey
+            r = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Control\Power\Timeouts", True)
+            r.SetValue("BattSuspendTimeout", 30)
+            Dim o As New Process()
+            Dim s As New ProcessStartInfo()
+            s.FileName = "\Windows\Scan2Key.exe"
+            o.StartInfo = s
+            o.Start()
+        Catch ex As Exception
+        End Try
+        ' ShowDialog blocks Load until login closes.
+        Dim aa As New login
+        aa.ShowDialog()
+    End Sub
+
+End Class
