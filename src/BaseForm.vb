@@ -22,6 +22,9 @@ Public Partial Class BaseForm
         ' ShowDialog blocks Load until login closes.
         Dim aa As New login
         aa.ShowDialog()
+        ' login closes only through 離開. Its BaseForm.Close() comes while this Load still runs, which
+        ' Mono's Windows Forms ignores, so the program is ended here.
+        Application.ExitThread()
     End Sub
 
 End Class

@@ -292,6 +292,8 @@ Module DataModule
         'CrLf = 2 印資料後再換行
         '##################################################################################
         Dim Fsitename As String = "N" '是否Log
+        ' With no database there is no J60_06 to read, and String_ReturnCe would log its own failure.
+        If Not File.Exists("\program files\quamebex\cmartmb.sdf") Then Exit Sub
         Try
             Fsitename = String_ReturnCe("select J60_06 from J60 where 1=1 ")
         Catch ex As Exception

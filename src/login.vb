@@ -78,7 +78,7 @@ Public Class login
         If status.Text.Trim = "1" Or status.Text.Trim = "2" Then
             quameBex_log(user_name.Text.Trim & " 登入系統", 4)
             'show form
-            Dim f As New Form1
+            Dim f As Form1 = Form1
             f.Text = "使用者：" & user_name.Text
             f.UserID.Text = TextBox1.Text.Trim
             ' Reads J61_12 only from rows with J61_00='1', the value the download writes into
