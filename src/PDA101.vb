@@ -41,7 +41,8 @@ Public Class PDA101
         If ChkTableExists("J63", cmd) Then
             MsgBox("查無基本資料，請先點選基本資料下載!!")
             conn.Close()
-            Me.Close()
+            ' Closed once Show has finished: under Mono a Load that closes its form fails the Show.
+            BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         Else
             conn.Close()
             IsRefreshGris = True

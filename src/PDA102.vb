@@ -21,7 +21,8 @@ Public Class PDA102
         If DataModule.ChkTableExists("J63", cmd) = True Then
             MsgBox("查無基本資料，請先點選基本資料下載!!")
             cn.Close()
-            Me.Close()
+            ' Closed once Show has finished: under Mono a Load that closes its form fails the Show.
+            BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             Exit Sub
         Else
             cn.Close()

@@ -21,9 +21,9 @@ Public Class openwin
         Dim cmd As New SqlCeCommand("", conn)
         Select Case Key.Text.Trim
             Case "PDA101_J62_01"
-                cmd.CommandText = "SELECT J62_01, J62_02, J62_24A FROM J62 WHERE J62_01 LIKE @Key2 OR J62_02 LIKE @Key2 ORDER BY J62_01 "
+                cmd.CommandText = "SELECT J62_01 AS 客戶代號, J62_02 AS 客戶名稱, J62_24A AS 單價類別 FROM J62 WHERE J62_01 LIKE @Key2 OR J62_02 LIKE @Key2 ORDER BY J62_01 "
             Case "PDA101_J63_08"
-                cmd.CommandText = "SELECT '' AS J63_V, J63_02, J63_12, J63_04, J63_22, J63_08, J63_01, J64_51 " & _
+                cmd.CommandText = "SELECT '' AS 選, J63_02 AS 品名, J63_12 AS 單位, J63_04 AS 貨號, J63_22 AS 卡號, J63_08 AS 條碼, J63_01 AS 品號, J64_51 AS 單價 " & _
                                   " FROM J63 LEFT JOIN J64 ON J63_01=J64_01 AND J64_05=@Key3 " & _
                                   " WHERE J63_08 LIKE @Key2 OR J63_02 LIKE @Key2 ORDER BY J63_02, J63_01 "
                 cmd.Parameters.AddWithValue("@Key3", Key3.Text.Trim)

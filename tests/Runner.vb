@@ -9,7 +9,7 @@ Module Runner
         For Each t As Type In GetType(Runner).Assembly.GetTypes()
             If Not t.Name.EndsWith("Tests") Then Continue For
             For Each m As Reflection.MethodInfo In t.GetMethods(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.DeclaredOnly)
-                If args.Length > 0 AndAlso Not m.Name.Contains(args(0)) Then Continue For
+                If args.Length > 0 AndAlso Not (t.Name & "." & m.Name).Contains(args(0)) Then Continue For
                 Ui.Reset()
                 Try
                     Try

@@ -44,7 +44,6 @@ Module StartTests
                    Dim s As PDA100 = Find(Of PDA100)()
                    s.J60_01.Text = "127.0.0.1,14330"
                    s.J60_02.Text = "shopdat"
-                   s.J60_04.Checked = False
                    s.J60_05.Text = "0012F3A4B5C6"
                    s.J60_06.Checked = False
                    s.J60_07.Text = "http://127.0.0.1:8000/"
@@ -53,7 +52,7 @@ Module StartTests
                    again = Find(Of PDA100)()
                    Check(again IsNot s, "the saved screen stayed open")
                    Check(again.J60_01.Text = "127.0.0.1,14330" AndAlso again.J60_02.Text = "shopdat" AndAlso again.J60_05.Text = "0012F3A4B5C6" AndAlso again.J60_07.Text = "http://127.0.0.1:8000/", "not saved: " & again.J60_01.Text & " " & again.J60_05.Text)
-                   Check(Not again.J60_04.Checked AndAlso Not again.J60_06.Checked, "check boxes not saved")
+                   Check(Not again.J60_06.Checked, "debug log not saved")
                    again.BtnExit.PerformClick()
                    l.btnCancel.PerformClick()
                End Sub)

@@ -67,7 +67,7 @@ Module Ui
     End Sub
 
     Sub Press(ByVal c As Control, ByVal key As Keys)
-        c.Focus()
+        If Not c.Focused Then c.Focus()
         Raise(c, "OnKeyDown", New KeyEventArgs(key))
     End Sub
 
@@ -97,15 +97,67 @@ Module Ui
         Sql("insert J61 values('1','1','A001','王小明',@p0,'S01')", kmConvertPwd("1234"))
     End Sub
 
-    ''' <summary>Customers C01 客戶甲 (price class 1) and C02 客戶乙 (class 2), and one unuploaded line for each code given.</summary>
+    ''' <summary>Customers C01 客戶甲 (price class 01) and C02 客戶乙 (class 02), and one unuploaded line for each code given.</summary>
     Sub Lines(ByVal ParamArray customerOfEachLine As String())
         Sql("create table J62 (J62_01 nvarchar(8), J62_02 nvarchar(50), J62_22 nvarchar(120), J62_24A nvarchar(8), J62_41 nvarchar(08))")
-        Sql("insert J62 (J62_01,J62_02,J62_24A) values ('C01','客戶甲','1')")
-        Sql("insert J62 (J62_01,J62_02,J62_24A) values ('C02','客戶乙','2')")
+        Sql("insert J62 (J62_01,J62_02,J62_24A) values ('C01','客戶甲','01')")
+        Sql("insert J62 (J62_01,J62_02,J62_24A) values ('C02','客戶乙','02')")
         Sql("create table J66 (J66_01 nvarchar(8), J66_02 nvarchar(20), J66_09 nvarchar(30), J66_50 int, J66_51 decimal(11,3), J66_52 decimal(9,0), J66_96 nvarchar(8), J66_97 datetime, J66_98 nvarchar(8), J66_99 datetime)")
         For i As Integer = 0 To customerOfEachLine.Length - 1
             Sql("insert J66 (J66_01,J66_02,J66_50,J66_51,J66_52) values (@p0,@p1,@p2,10,@p3)", customerOfEachLine(i), "P" & i.ToString("000"), i + 1, i + 1)
         Next
+    End Sub
+
+    Private Server As Process
+    Private ServerPath As String
+
+    ''' <summary>
+    ''' Serves tests/data (I06.txt, I04.txt, V34.txt) on 127.0.0.1 with Python's static file server,
+    ''' once a run, and returns the folder's address for 基本資料路徑.
+    ''' </summary>
+    Function BasicDataPath() As String
+        If Server Is Nothing Then
+            Dim port As Integer = FreePort()
+            Dim data As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../data"))
+            Server = Process.Start(New ProcessStartInfo("python3", "-m http.server " & port & " --bind 127.0.0.1 --directory """ & data & """") With {.UseShellExecute = False, .RedirectStandardError = True})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Server.Kill()
+            ServerPath = "http://127.0.0.1:" & port & "/"
+            WaitFor(port)
+        End If
+        Return ServerPath
+    End Function
+
+    Function FreePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    Sub WaitFor(ByVal port As Integer)
+        For i As Integer = 1 To 100
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+                    Return
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Throw New Exception("nothing listens on port " & port)
+    End Sub
+
+    ''' <summary>Points 基本資料路徑 at the test data and runs 基本資料下載 from the main menu.</summary>
+    Sub Download(ByVal m As Form1)
+        Sql("update J60 set J60_07=@p0", BasicDataPath())
+        Answer("Y")
+        m.DownLoad.PerformClick()
+    End Sub
+
+    ''' <summary>Types into a box the way a user does: focus first, then the text.</summary>
+    Sub Type(ByVal c As Control, ByVal text As String)
+        c.Focus()
+        c.Text = text
     End Sub
 
     ''' <summary>Logs in through the login screen as A001 and hands the main menu to the step.</summary>
