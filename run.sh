@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # quameBex on Mono: ./run.sh test (build, then run the tests under Xvfb) or ./run.sh start
-# (build, then start the program on $DISPLAY, or under Xvfb when there is none).
+# (build, then start the program on $DISPLAY, or under Xvfb when there is none) or
+# ./run.sh server [PORT] [FOLDER] (build, then start the back-office server stand-in).
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -12,6 +13,7 @@ folder() {
   mkdir -p "/program files/quamebex"
   [ -e "/program files/quameBex" ] || ln -s quamebex "/program files/quameBex"
   [ -e "/Program Files" ] || ln -s "program files" "/Program Files"
+  cp stubs/CmdSwitch/bin/Debug/net48/CmdSwitch.exe "/program files/quamebex/"
 }
 
 dotnet build tests/quameBex.Tests.vbproj -nologo -v q
@@ -21,5 +23,6 @@ case "${1:-start}" in
   start)
     if [ -n "${DISPLAY:-}" ]; then mono src/bin/Debug/net48/quameBex.exe
     else xvfb-run -a -s "-screen 0 800x600x24" mono src/bin/Debug/net48/quameBex.exe; fi ;;
-  *) echo "usage: ./run.sh test|start" >&2; exit 2 ;;
+  server) mono stubs/TdsServer/bin/Debug/net48/TdsServer.exe "${2:-14330}" "${3:-server-data}" cmartdat ;;
+  *) echo "usage: ./run.sh test|start|server" >&2; exit 2 ;;
 esac

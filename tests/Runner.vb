@@ -6,6 +6,9 @@ Module Runner
     <STAThread()>
     Function Main(ByVal args As String()) As Integer
         Dim passed As Integer = 0, failed As Integer = 0
+        ' The upload's mobile-network probe asks an outside host: a proxy on this machine that
+        ' nothing answers keeps it here. Local addresses go direct.
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:" & Ui.FreePort(), True)
         For Each t As Type In GetType(Runner).Assembly.GetTypes()
             If Not t.Name.EndsWith("Tests") Then Continue For
             For Each m As Reflection.MethodInfo In t.GetMethods(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.DeclaredOnly)

@@ -147,6 +147,45 @@ Module Ui
         Throw New Exception("nothing listens on port " & port)
     End Sub
 
+    Private BackOfficeServer As Process
+    Private BackOfficePort As Integer
+    Private Catalogs As Integer
+
+    ''' <summary>
+    ''' Starts the back-office server stand-in once a run and points 系統設定 at it, with a catalog of
+    ''' the test's own; returns that catalog's database file.
+    ''' </summary>
+    Function BackOffice() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "quamebex-backoffice")
+        If BackOfficeServer Is Nothing Then
+            BackOfficePort = FreePort()
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+            Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/TdsServer/bin/Debug/net48/TdsServer.exe"))
+            BackOfficeServer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & BackOfficePort & " """ & folder & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() BackOfficeServer.Kill()
+            WaitFor(BackOfficePort)
+        End If
+        Catalogs += 1
+        Sql("update J60 set J60_01=@p0, J60_02=@p1", "127.0.0.1," & BackOfficePort, "shop" & Catalogs)
+        ' The stand-in makes V02 and J35 at the first login to a catalog.
+        Using c As New SqlClient.SqlConnection("Data Source=127.0.0.1," & BackOfficePort & ";Initial Catalog=shop" & Catalogs & ";User ID=sa;Password=test")
+            c.Open()
+        End Using
+        Return Path.Combine(folder, "shop" & Catalogs & ".db")
+    End Function
+
+    ''' <summary>Runs SQL on a back-office database file, as the README's sqlite3 does; returns column 0 of the first row.</summary>
+    Function ServerSql(ByVal db As String, ByVal text As String, ByVal ParamArray values As Object()) As String
+        Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & db)
+            conn.Open()
+            Dim cmd As New Mono.Data.Sqlite.SqliteCommand(text, conn)
+            For i As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            Return Convert.ToString(cmd.ExecuteScalar())
+        End Using
+    End Function
+
     ''' <summary>Points 基本資料路徑 at the test data and runs 基本資料下載 from the main menu.</summary>
     Sub Download(ByVal m As Form1)
         Sql("update J60 set J60_07=@p0", BasicDataPath())
