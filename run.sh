@@ -4,7 +4,7 @@
 # ./run.sh server [PORT] [FOLDER] (build, then start the back-office server stand-in).
 set -euo pipefail
 cd "$(dirname "$0")"
-export MONO_IOMAP=all
+export MONO_IOMAP=all FONTCONFIG_FILE="$PWD/fonts.conf"
 
 # The program's folder, \program files\quamebex on the device. The code spells it three ways and
 # Mono's MONO_IOMAP turns backslashes into slashes but leaves the case, so the other spellings

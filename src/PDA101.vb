@@ -638,6 +638,8 @@ Public Class PDA101
         frm2.J66_01c.Text = J62_02.Text.Trim
         frm2.txtCount.Text = "1"
         frm2.ShowDialog()
+        ' Left to the finalizer, the screen's Dispose under Mono lays out its disposed owner and fails.
+        frm2.Dispose()
     End Sub
 
     Private Sub J66_52_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J66_52.GotFocus

@@ -46,7 +46,7 @@ Public Class bluetooth
 
         '在 InitializeComponent() 呼叫之後加入任何初始設定
         StartupPath = System.IO.Path.GetDirectoryName _
-                     (System.Reflection.[Assembly].GetExecutingAssembly().GetName().CodeBase)
+                     (System.Reflection.[Assembly].GetExecutingAssembly().Location)
         '載入標籤資料
         PrintFile = System.IO.Path.Combine(StartupPath, "Print.txt")
         If File.Exists(PrintFile) = False Then
