@@ -193,6 +193,15 @@ Module Ui
         m.DownLoad.PerformClick()
     End Sub
 
+    ''' <summary>Opens 巡補作業 from the main menu and enters the customer's code, as a user does.</summary>
+    Function Replenishment(ByVal m As Form1, ByVal customer As String) As PDA101
+        m.PDA101.PerformClick()
+        Dim p As PDA101 = Find(Of PDA101)()
+        Type(p.J62_01, customer)
+        Press(p.J62_01, Keys.Enter)
+        Return p
+    End Function
+
     ''' <summary>Types into a box the way a user does: focus first, then the text.</summary>
     Sub Type(ByVal c As Control, ByVal text As String)
         c.Focus()
