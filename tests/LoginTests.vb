@@ -11,8 +11,7 @@ Module LoginTests
                    l.TextBox2.Text = "1234"
                    [Then](Sub(m)
                               title = m.Text
-                              Answer("Y")
-                              CType(m, Form1).MenuItem4.PerformClick()
+                              Logout(CType(m, Form1))
                           End Sub)
                    Press(l.TextBox2, Keys.Enter)
                    l.btnCancel.PerformClick()
@@ -58,8 +57,7 @@ Module LoginTests
                       s.ClearLog.PerformClick()
                       Check(s.flength.Text = "0KB" AndAlso New FileInfo(LogFile).Length <= 2, "log not cleared")
                       s.BtnExit.PerformClick()
-                      Answer("Y")
-                      m.MenuItem4.PerformClick()
+                      Logout(m)
                   End Sub)
         BaseForm.Main()
         Check(shown.Contains(" 王小明 手動刪除補貨" & vbCrLf), "log shown: " & shown)
@@ -91,8 +89,7 @@ Module LoginTests
                       Answer("N")
                       m.MenuItem4.PerformClick()
                       stillOpen = m.Visible
-                      Answer("Y")
-                      m.MenuItem4.PerformClick()
+                      Logout(m)
                   End Sub)
         BaseForm.Main()
         Check(stillOpen, "logged out after cancel")

@@ -17,8 +17,7 @@ Module PrintTests
                       [Then](Sub(f) screen(CType(f, bluetooth)))
                       p.BtnPrint.PerformClick()
                       p.Close()
-                      Answer("Y")
-                      m.MenuItem4.PerformClick()
+                      Logout(m)
                   End Sub)
         BaseForm.Main()
     End Sub

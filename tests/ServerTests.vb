@@ -15,8 +15,7 @@ Module ServerTests
                    l.TextBox2.Text = "5678"
                    [Then](Sub(m)
                               title = m.Text
-                              Answer("Y")
-                              CType(m, Form1).MenuItem4.PerformClick()
+                              Logout(CType(m, Form1))
                           End Sub)
                    l.btnlogin.PerformClick()
                    l.btnCancel.PerformClick()
@@ -48,8 +47,7 @@ Module ServerTests
         LoginThen(Sub(m)
                       m.PDA101.PerformClick()
                       Find(Of PDA101)().btnUpload.PerformClick()
-                      Answer("Y")
-                      m.MenuItem4.PerformClick()
+                      Logout(m)
                   End Sub)
         BaseForm.Main()
     End Sub

@@ -193,6 +193,12 @@ Module Ui
         m.DownLoad.PerformClick()
     End Sub
 
+    ''' <summary>登出, confirmed.</summary>
+    Sub Logout(ByVal m As Form1)
+        Answer("Y")
+        m.MenuItem4.PerformClick()
+    End Sub
+
     ''' <summary>Opens 巡補作業 from the main menu and enters the customer's code, as a user does.</summary>
     Function Replenishment(ByVal m As Form1, ByVal customer As String) As PDA101
         m.PDA101.PerformClick()
