@@ -7,7 +7,6 @@ Module PrintTests
     Private Sub PrintScreenThen(ByVal screen As Action(Of bluetooth))
         StaffDatabase()
         Lines("C01", "C01", "C02")
-        Sql("create table J63 (J63_01 nvarchar(20), J63_02 nvarchar(60), J63_04 nvarchar(8), J63_08 nvarchar(16), J63_12 nvarchar(6), J63_22 nvarchar(10))")
         Sql("insert J63 (J63_01,J63_02,J63_04,J63_12) values ('P000','可口可樂','A-100','瓶'), ('P001','舒跑','A-200','罐')")
         Sql("update J60 set J60_05=@p0", Mac)
         File.Delete(Label)

@@ -43,7 +43,6 @@ Module ServerTests
 
     ''' <summary>Opens 巡補作業 from the main menu and runs 上傳.</summary>
     Private Sub Upload()
-        Sql("create table J63 (J63_01 nvarchar(20), J63_02 nvarchar(60), J63_04 nvarchar(8), J63_08 nvarchar(16), J63_12 nvarchar(6), J63_22 nvarchar(10))")
         LoginThen(Sub(m)
                       m.PDA101.PerformClick()
                       Find(Of PDA101)().btnUpload.PerformClick()

@@ -97,11 +97,12 @@ Module Ui
         Sql("insert J61 values('1','1','A001','王小明',@p0,'S01')", kmConvertPwd("1234"))
     End Sub
 
-    ''' <summary>Customers C01 客戶甲 (price class 01) and C02 客戶乙 (class 02), and one unuploaded line for each code given.</summary>
+    ''' <summary>Customers C01 客戶甲 (price class 01) and C02 客戶乙 (class 02), one unuploaded line for each code given, and an empty product table J63.</summary>
     Sub Lines(ByVal ParamArray customerOfEachLine As String())
         Sql("create table J62 (J62_01 nvarchar(8), J62_02 nvarchar(50), J62_22 nvarchar(120), J62_24A nvarchar(8), J62_41 nvarchar(08))")
         Sql("insert J62 (J62_01,J62_02,J62_24A) values ('C01','客戶甲','01')")
         Sql("insert J62 (J62_01,J62_02,J62_24A) values ('C02','客戶乙','02')")
+        Sql("create table J63 (J63_01 nvarchar(20), J63_02 nvarchar(60), J63_04 nvarchar(8), J63_08 nvarchar(16), J63_12 nvarchar(6), J63_22 nvarchar(10))")
         Sql("create table J66 (J66_01 nvarchar(8), J66_02 nvarchar(20), J66_09 nvarchar(30), J66_50 int, J66_51 decimal(11,3), J66_52 decimal(9,0), J66_96 nvarchar(8), J66_97 datetime, J66_98 nvarchar(8), J66_99 datetime)")
         For i As Integer = 0 To customerOfEachLine.Length - 1
             Sql("insert J66 (J66_01,J66_02,J66_50,J66_51,J66_52) values (@p0,@p1,@p2,10,@p3)", customerOfEachLine(i), "P" & i.ToString("000"), i + 1, i + 1)

@@ -8,7 +8,6 @@
  * what is sent to it is appended to PRINTER_FILE with that address in the name.
  */
 #include <stdio.h>
-#include <stdlib.h>
 #include <string.h>
 
 #define RADIO_FILE "/program files/quamebex/bthmode.txt"

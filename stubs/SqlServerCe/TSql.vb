@@ -3,6 +3,9 @@
 ' run that SQL as it stands. Text inside quotes is left alone.
 Friend NotInheritable Class TSql
 
+    ''' <summary>A quoted string, with its doubled quotes.</summary>
+    Private Const InQuotes As String = "'(?:[^']|'')*'"
+
     Private Shared ReadOnly Rules As String(,) = {
         {"\s+WITH\s*\(\s*NOLOCK\s*\)", ""},
         {"\bgetdate\s*\(\s*\)", "datetime('now','localtime')"},
@@ -16,7 +19,7 @@ Friend NotInheritable Class TSql
     ''' <summary>The SQL in SQLite's form.</summary>
     Public Shared Function ToSqlite(ByVal sql As String) As String
         Dim quoted As New List(Of String)
-        Dim text As String = Regex.Replace(sql, "'(?:[^']|'')*'", Function(m As Match)
+        Dim text As String = Regex.Replace(sql, InQuotes, Function(m As Match)
                                                                       quoted.Add(m.Value)
                                                                       Return ChrW(1) & (quoted.Count - 1).ToString() & ChrW(1)
                                                                   End Function)
@@ -29,7 +32,7 @@ Friend NotInheritable Class TSql
     ''' <summary>The @-parameters that the SQL uses, outside quotes, each once, as the SQL spells them.</summary>
     Public Shared Function ParameterNames(ByVal sql As String) As List(Of String)
         Dim names As New List(Of String)
-        For Each m As Match In Regex.Matches(Regex.Replace(sql, "'(?:[^']|'')*'", ""), "@\w+")
+        For Each m As Match In Regex.Matches(Regex.Replace(sql, InQuotes, ""), "@\w+")
             If Not names.Exists(Function(n) String.Equals(n, m.Value, StringComparison.OrdinalIgnoreCase)) Then names.Add(m.Value)
         Next
         Return names
