@@ -12,11 +12,13 @@ Public Partial Class BaseForm
             Dim r As Microsoft.Win32.RegistryKey
             r = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("System\CurrentControlSet\Control\Power\Timeouts", True)
             r.SetValue("BattSuspendTimeout", 30)
+            r.Close()
             Dim o As New Process()
             Dim s As New ProcessStartInfo()
             s.FileName = "\Windows\Scan2Key.exe"
             o.StartInfo = s
             o.Start()
+            o.Dispose()
         Catch ex As Exception
         End Try
         ' ShowDialog blocks Load until login closes.

@@ -193,17 +193,14 @@ Module DataModule
         End If
 
         ' Enumerate the errors to a message box.
-        For Each err As SqlCeError In errorCollection
-            bld.Append(ControlChars.Cr & " Error Code : " & err.HResult.ToString("X"))
+        For Each err As SqlClient.SqlError In errorCollection
+            bld.Append(ControlChars.Cr & " Error Code : " & err.Number)
             bld.Append(ControlChars.Cr & " Message : " & err.Message)
-            bld.Append(ControlChars.Cr & " Minor Err : " & err.NativeError)
+            bld.Append(ControlChars.Cr & " Minor Err : " & err.State)
             bld.Append(ControlChars.Cr & " Source : " & err.Source)
-            For Each numPar As Integer In err.NumericErrorParameters
-                If numPar <> 0 Then bld.Append(ControlChars.Cr & " Num. Par. : " & numPar)
-            Next
-            For Each errPar As String In err.ErrorParameters
-                If String.Empty <> errPar Then bld.Append(ControlChars.Cr & " Err. Par. : " & errPar)
-            Next
+            ' A server error carries a line and a procedure in place of the compact edition's parameters.
+            If err.LineNumber <> 0 Then bld.Append(ControlChars.Cr & " Line : " & err.LineNumber)
+            If String.Empty <> err.Procedure Then bld.Append(ControlChars.Cr & " Procedure : " & err.Procedure)
             MessageBox.Show(bld.ToString())
             bld.Remove(0, bld.Length)
         Next err
@@ -256,6 +253,7 @@ Module DataModule
                     thisLabel.Visible = False
                     Dim locAdj As Point = targetPB.Location
                     Dim textBounds As Rectangle = thisLabel.Bounds
+                    Dim brush As New SolidBrush(thisLabel.ForeColor)
 
                     ' Moves the label bounds into PictureBox coordinates. A label at (50,30) over
                     ' a PictureBox at (10,10) is painted at (40,20).
@@ -263,20 +261,21 @@ Module DataModule
                     textBounds.Y = textBounds.Y - targetPB.Location.Y
 
                     If thisLabel.TextAlign = System.Drawing.ContentAlignment.TopLeft Then
-                        grx.DrawString(thisLabel.Text, thisLabel.Font, New SolidBrush(thisLabel.ForeColor), textBounds)
+                        grx.DrawString(thisLabel.Text, thisLabel.Font, brush, textBounds)
                     ElseIf thisLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter Then
                         Dim mysize As SizeF = grx.MeasureString(thisLabel.Text, thisLabel.Font)
                         ' Centres the measured text on the label. With label X 40, width 100 and
                         ' text 60 wide, firstx = 40 + 50 - 30 = 60.
                         Dim firstx As Integer = textBounds.X + thisLabel.Width / 2 - CInt(mysize.Width) \ 2
                         Dim textRect As New Rectangle(firstx, textBounds.Top, mysize.Width, mysize.Height)
-                        grx.DrawString(thisLabel.Text, thisLabel.Font, New SolidBrush(thisLabel.ForeColor), textRect)
+                        grx.DrawString(thisLabel.Text, thisLabel.Font, brush, textRect)
                     ElseIf thisLabel.TextAlign = System.Drawing.ContentAlignment.TopRight Then
                         Dim mysize As SizeF = grx.MeasureString(thisLabel.Text, thisLabel.Font)
                         Dim firstx As Integer = textBounds.Right - mysize.Width
                         Dim textRect As New Rectangle(firstx, textBounds.Top, mysize.Width, mysize.Height)
-                        grx.DrawString(thisLabel.Text, thisLabel.Font, New SolidBrush(thisLabel.ForeColor), textRect)
+                        grx.DrawString(thisLabel.Text, thisLabel.Font, brush, textRect)
                     End If
+                    brush.Dispose()
                 End If
             End If
         Next
@@ -292,13 +291,16 @@ Module DataModule
         'CrLf = 2 印資料後再換行
         '##################################################################################
         Dim Fsitename As String = "N" '是否Log
-        ' With no database there is no J60_06 to read, and String_ReturnCe would log its own failure.
-        If Not File.Exists("\program files\quamebex\cmartmb.sdf") Then Exit Sub
+        ' String_ReturnCe logs its own failure through here: while J60_06 is being read, that log is skipped.
+        Static readingJ60_06 As Boolean
+        If readingJ60_06 Then Exit Sub
+        readingJ60_06 = True
         Try
             Fsitename = String_ReturnCe("select J60_06 from J60 where 1=1 ")
         Catch ex As Exception
             Fsitename = "N"
         End Try
+        readingJ60_06 = False
         ' Logs only when J60_06 is exactly "Y". If the read fails, String_ReturnCe returns "",
         ' which also turns logging off.
         If Fsitename <> "Y" Then Exit Sub

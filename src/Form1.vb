@@ -232,8 +232,8 @@ Public Class Form1
             Dim J62_24A As String = ""
             Dim J62_41 As String = ""
             Dim sqlconn As New SqlCeConnection(DataModule.ConnectStringCe)
-            sqlconn.Open()
             Try
+                sqlconn.Open()
                 sqlcmd = New SqlCeCommand("", sqlconn)
                 ' ChkTableExists returning True leads to creating the table, so True means J62
                 ' does not exist yet.
@@ -331,8 +331,8 @@ Public Class Form1
             Dim J63_12 As String = ""
             Dim J63_22 As String = ""
             Dim sqlconn As New SqlCeConnection(DataModule.ConnectStringCe)
-            sqlconn.Open()
             Try
+                sqlconn.Open()
                 sqlcmd = New SqlCeCommand("", sqlconn)
                 If DataModule.ChkTableExists("J63", sqlcmd) = True Then
                     sqlcmd.CommandText = "create table J63 " & _
@@ -419,8 +419,8 @@ Public Class Form1
             Dim J64_05 As String = "" '策略
             Dim J64_51 As String = ""
             Dim sqlconn As New SqlCeConnection(DataModule.ConnectStringCe)
-            sqlconn.Open()
             Try
+                sqlconn.Open()
                 sqlcmd = New SqlCeCommand("", sqlconn)
                 If DataModule.ChkTableExists("J64", sqlcmd) = True Then
                     sqlcmd.CommandText = "create table J64 " & _
@@ -494,6 +494,7 @@ Public Class Form1
         If frmRequest.YN.Text.Trim = "Y" Then
             Me.Close()
         End If
+        frmRequest.Dispose()
     End Sub
 
 End Class

@@ -80,11 +80,13 @@ Public Class PDA100
                 flength.Text = "0KB"
             End If
         End If
+        rq.Dispose()
     End Sub
 
     Private Sub OpenLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenLog.Click
         Dim log As New cmartlog
         log.ShowDialog()
+        log.Dispose()
 
     End Sub
 

@@ -78,6 +78,7 @@ Public Class PDA101
             cmd.ExecuteNonQuery()
 
         End If
+        conn.Close()
     End Sub
     Sub CreateGrid()
         Dim tb As DataGridTableStyle
@@ -277,7 +278,11 @@ Public Class PDA101
 
                     cmd.Parameters.Add("@J66_52", SqlDbType.NVarChar).Value = J66_52.Text.Trim
                     cmd.Parameters.Add("@J66_96", SqlDbType.NVarChar).Value = Form1.UserID.Text
-                    cmd.ExecuteNonQuery()
+                    Try
+                        cmd.ExecuteNonQuery()
+                    Finally
+                        conn.Close()
+                    End Try
                     If IsRefreshGris Then
                         RefreshGrid(False)
                     End If
@@ -523,6 +528,8 @@ Public Class PDA101
                     MsgBox("請先輸入客戶代號!!")
                     J63_08.Text = ""
                     J63_08.Focus()
+                    isEnter = "N"
+                    Exit Sub
                 End If
                 J63_02.Text = ""
                 J63_02.Text = String_ReturnCe("select J63_02 from J63 where J63_08='" & J63_08.Text.Trim.Replace("'", "''") & "'")

@@ -264,6 +264,7 @@ Public Class bluetooth
                 uniUnloadBTPort(hBt)
                 hBt = IntPtr.Zero
             End If
+            If conn IsNot Nothing Then conn.Close()
             '.....Enabled Button and Text
             Button1.Enabled = InlineAssignHelper(Button2.Enabled, InlineAssignHelper(Me.txtCount.Enabled, True))
             '.....Enabled Button and Text
@@ -301,6 +302,7 @@ Public Class bluetooth
 
             If hCom = IntPtr.Zero Then
                 uniUnloadBTPort(hBt)
+                hBt = IntPtr.Zero
                 MessageBox.Show("Bluetooth open fial")
                 Cursor.Current = Cursors.Default
                 Return False

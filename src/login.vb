@@ -58,7 +58,7 @@ Public Class login
             End If
 
         Catch ex As Exception
-
+            If conn IsNot Nothing Then conn.Close()
         End Try
         If errString = 0 Then
             MsgBox("帳號輸入錯誤!!", 0, Nothing)  ' 0：帳號輸入錯誤!!
@@ -144,8 +144,8 @@ Public Class login
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
         quameBex_log("帳號資料更新開始", 0)
-        ' The form stays disabled during the download. The connection-failure branch enables it
-        ' again before leaving.
+        ' The form stays disabled during the download. The connection-failure branch and the
+        ' local write's Finally enable it again before leaving.
         Me.Enabled = False
         ProgressBar1.Visible = True
         ProgressBar1.Maximum = 100
@@ -160,7 +160,7 @@ Public Class login
         db = String_ReturnCe("select J60_02 from J60 where 1=1 ")
 
 
-        conn2 = New SqlConnection("Data Source=" & ip & ";Initial Catalog=" & db & ";Persist Security Info=True;User ID=sa;Password=CHANGE_ME")    ' make connection string
+        conn2 = New SqlConnection("Data Source=" & ip & ";Initial Catalog=" & db & ";Persist Security Info=True;User ID=" & ConfigurationManager.AppSettings("ServerUser") & ";Password=" & ConfigurationManager.AppSettings("ServerPassword"))    ' make connection string
         Try
             conn2.Open()   ' 試著連線
             Icmd1 = New SqlClient.SqlDataAdapter("select V02_00A,V02_01,V02_02,V02_03,V02_12 from V02 ", conn2)   ' the sql command query you want Data Select to be in this step
@@ -169,6 +169,7 @@ Public Class login
             Icmd1.Fill(ds, "V02")  ' move the data back to local table
 
         Catch ex As Exception
+            conn2.Close()
             Me.Enabled = True
             ProgressBar1.Visible = False
             ProgressBar1.Value = 1
@@ -179,8 +180,8 @@ Public Class login
         conn2.Close()
 
         conn1 = New SqlCeConnection(ConnectStringCe())
-        conn1.Open()
         Try
+            conn1.Open()
             Dim cmd1 As New SqlCeCommand("", conn1)
             '更新資料 Write the local table
             If ChkTableExists("J61", cmd1) Then
@@ -231,6 +232,8 @@ Public Class login
         Catch ex As SqlCeException
             ShowCEErrors(ex)
         Finally
+            ProgressBar1.Visible = False
+            Me.Enabled = True
             conn1.Close()
             ds.Clear()
             conn1.Dispose()
@@ -286,6 +289,7 @@ Public Class login
             MsgBox(resp.StatusDescription & " " & resp.ResponseUri.AbsoluteUri)
         Else
             Req2.Credentials = CredentialCache.DefaultCredentials
+            If resp IsNot Nothing Then resp.Close()
             Try
                 resp = Req2.GetResponse()
             Catch ex As Exception

@@ -15,16 +15,21 @@ Module LocalTests
         Check(File.ReadAllText(LogFile).Contains("王小明 V34：C03/"), "short line not logged")
     End Sub
 
-    Public Sub DownloadFromAnUnreachablePathFails()
+    Public Sub DownloadFromAnUnreachablePathOrWithoutTheDatabaseFails()
         StaffDatabase()
         LoginThen(Sub(m)
                       Sql("update J60 set J60_07=@p0", "http://127.0.0.1:" & FreePort() & "/")
                       Answer("Y")
                       m.DownLoad.PerformClick()
+                      Answer("Y")
+                      m.MenuItem3.PerformClick()
+                      Answer("Y")
+                      m.DownLoad.PerformClick()
+                      Check(m.Enabled, "main menu left disabled")
                       Logout(m)
                   End Sub)
         BaseForm.Main()
-        Check(Said("錯誤：基本資料更新失敗!!"), "messages " & String.Join("|", Messages))
+        Check(Messages.FindAll(Function(t) t = "錯誤：基本資料更新失敗!!").Count = 2, "messages " & String.Join("|", Messages))
     End Sub
 
     Public Sub ReplenishmentSavesUpdatesEditsAndDeletesLines()
@@ -37,9 +42,11 @@ Module LocalTests
                       Type(p.J63_08, "4710001")
                       Press(p.J63_08, Keys.Enter)
                       Check(p.J63_02.Text = "可口可樂" AndAlso p.J66_52.Focused, "product " & p.J63_02.Text)
+                      Dim open As Integer = DatabaseFiles()
                       Type(p.J66_52, "3")
                       Type(p.J66_09, "上層")
                       Press(p.J66_09, Keys.Enter)
+                      Check(DatabaseFiles() = open, "the save left the database open")
                       Check(String_ReturnCe("select J66_02 || '/' || J66_52 || '/' || J66_51 || '/' || J66_09 || '/' || J66_96 from J66 where J66_01='C01'") = "P001/3/12.5/上層/A001", "saved " & String_ReturnCe("select J66_02 || '/' || J66_52 || '/' || J66_51 || '/' || J66_09 || '/' || J66_96 from J66"))
                       Check(CType(p.Grid1.DataSource, DataTable).Rows.Count = 1 AndAlso Not p.J62_01.Enabled, "grid or customer lock")
                       Type(p.J63_08, "4710001")
@@ -64,6 +71,11 @@ Module LocalTests
         BaseForm.Main()
         Check(p.IsDisposed, "巡補作業 not closed")
     End Sub
+
+    ''' <summary>How many files this process holds open on the local database.</summary>
+    Private Function DatabaseFiles() As Integer
+        Return Directory.GetFiles("/proc/self/fd").Count(Function(fd) Mono.Unix.UnixPath.TryReadLink(fd) = Database)
+    End Function
 
     ''' <summary>Taps a row of the lookup window's grid.</summary>
     Private Sub TapRow(ByVal o As openwin, ByVal row As Integer)

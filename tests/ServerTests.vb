@@ -41,6 +41,19 @@ Module ServerTests
         Check(usable AndAlso String_ReturnCe("select J61_01 from J61") = "A001", "login not usable or J61 changed")
     End Sub
 
+    Public Sub StaffDownloadWithARepeatedAccountLeavesLoginUsable()
+        CreateJ60()
+        ServerSql(BackOffice(), "insert into V02 values ('1','B002','李大同','','S02'), ('1','B002','李大同','','S02')")
+        [Then](Sub(f)
+                   Dim l As login = CType(f, login)
+                   l.MenuItem2.PerformClick()
+                   Check(l.Enabled AndAlso Not l.ProgressBar1.Visible, "login left disabled")
+                   l.btnCancel.PerformClick()
+               End Sub)
+        BaseForm.Main()
+        Check(Messages.Exists(Function(t) t.Contains("UNIQUE")), "messages " & String.Join("|", Messages))
+    End Sub
+
     ''' <summary>Opens 巡補作業 from the main menu and runs 上傳.</summary>
     Private Sub Upload()
         LoginThen(Sub(m)

@@ -14,6 +14,17 @@ Module StartTests
         Check(shown.StartsWith("帳號最近更新日期："), "login said " & shown)
     End Sub
 
+    Public Sub StartWithAnUnreadableDatabaseStillShowsLogin()
+        File.WriteAllText(Database, New String("x"c, 1024))
+        Dim shown As String = Nothing
+        [Then](Sub(f)
+                   shown = CType(f, login).msg1.Text
+                   CType(f, login).btnCancel.PerformClick()
+               End Sub)
+        BaseForm.Main()
+        Check(shown = "帳號最近更新日期：", "login said " & shown)
+    End Sub
+
     Public Sub FirstRunOpensSettingsAndCreatesTheDatabase()
         Dim server As String = "", path As String = "", logOn As Boolean
         [Then](Sub(f)

@@ -233,6 +233,7 @@ Module Ui
         Catch ex As Exception
             Failures.Add(f.Name & ": " & ex.ToString())
             For Each o As Form In OpenForms()
+                o.Enabled = True
                 o.Close()
             Next
         End Try

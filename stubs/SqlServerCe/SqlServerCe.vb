@@ -94,7 +94,8 @@ Public Class SqlCeCommand
 
     Public Function ExecuteReader() As SqlCeDataReader
         Try
-            Return New SqlCeDataReader(ToSqlite().ExecuteReader())
+            Dim cmd As SqliteCommand = ToSqlite()
+            Return New SqlCeDataReader(cmd.ExecuteReader(), cmd)
         Catch ex As Exception
             Throw New SqlCeException(ex.Message, ex)
         End Try
@@ -125,9 +126,12 @@ End Class
 
 Public Class SqlCeDataReader
     Private ReadOnly Inner As SqliteDataReader
+    Private ReadOnly Command As SqliteCommand
 
-    Friend Sub New(ByVal reader As SqliteDataReader)
+    ''' <summary>Closing the reader disposes its command too, so that closing the connection closes the file, as the engine does.</summary>
+    Friend Sub New(ByVal reader As SqliteDataReader, ByVal command As SqliteCommand)
         Inner = reader
+        Me.Command = command
     End Sub
 
     Public Function Read() As Boolean
@@ -146,6 +150,7 @@ Public Class SqlCeDataReader
 
     Public Sub Close()
         Inner.Close()
+        Command.Dispose()
     End Sub
 End Class
 
