@@ -1,4 +1,4 @@
-''' <summary>Jobs 7 to 9: 基本資料下載, 巡補作業 and 價格查詢.</summary>
+''' <summary>Tests of 基本資料下載, 巡補作業 and 價格查詢.</summary>
 Module LocalTests
 
     Public Sub DownloadFillsPricesProductsAndCustomersKeepingFirstKeys()

@@ -1,4 +1,4 @@
-''' <summary>Jobs 4 to 6: the activity log, login and the main menu.</summary>
+''' <summary>Tests of the activity log, login and the main menu.</summary>
 Module LoginTests
 
     Public Sub EnterInThePasswordLogsInWithTheUsersName()

@@ -1,4 +1,4 @@
-''' <summary>Job 12: 列印, through the Bluetooth printer and radio stand-ins.</summary>
+''' <summary>Tests of 列印, through the Bluetooth printer and radio stand-ins.</summary>
 Module PrintTests
     Private Const Mac As String = "0012F3A4B5C6"
     Private Const Label As String = Folder & "printer-" & Mac & ".txt"

@@ -1,4 +1,4 @@
-''' <summary>Jobs 10 and 11: 下載人員 and 上傳, against the back-office server stand-in.</summary>
+''' <summary>Tests of 下載人員 and 上傳, against the back-office server stand-in.</summary>
 Module ServerTests
 
     Public Sub StaffDownloadReplacesJ61AndTheNewStaffCanLogIn()

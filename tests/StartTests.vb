@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 3: the start, the first run and 系統設定.</summary>
+''' <summary>Tests of the start, the first run and 系統設定.</summary>
 Module StartTests
 
     Public Sub StartShowsLoginWithItsPicture()
