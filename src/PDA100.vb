@@ -2,7 +2,7 @@ Imports System.IO
 Public Class PDA100
     Dim ds As New DataSet
 
-    Private Sub KMJ700_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PDA100_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If System.IO.File.Exists("\program files\quamebex\cmartmb.sdf") = False Then
             msg1.Visible = True
         Else
