@@ -18,7 +18,7 @@ Public Class PDA101
     Dim J60_04 As String = ""
     Dim IP As String = ""
     Dim DBname As String = ""
-    Dim IsRefreshGris As Boolean
+    Dim IsRefreshGrid As Boolean
     Dim IsCHK As Boolean
     Dim MAXCNT As Integer
 
@@ -45,7 +45,7 @@ Public Class PDA101
             BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         Else
             conn.Close()
-            IsRefreshGris = True
+            IsRefreshGrid = True
             IsCHK = True
             CreateJ66()
             CreateGrid()
@@ -283,7 +283,7 @@ Public Class PDA101
                     Finally
                         conn.Close()
                     End Try
-                    If IsRefreshGris Then
+                    If IsRefreshGrid Then
                         RefreshGrid(False)
                     End If
                     ClearITEM()
@@ -421,7 +421,7 @@ Public Class PDA101
                 ' Suppresses the reload after each save, so the list is reloaded once after the
                 ' loop. RefreshGrid also recomputes MAXCNT, so lines inserted in this loop share
                 ' the J66_50 value current at its start.
-                IsRefreshGris = False
+                IsRefreshGrid = False
                 For i = 0 To CType(frm2.Grid1.DataSource, DataTable).Rows.Count - 1
                     ' A "V" in column 0 marks a ticked row. In that window, columns 6, 1, 5 and 7
                     ' hold product code, name, barcode and price.
@@ -436,7 +436,7 @@ Public Class PDA101
                         BtnSave_Click(sender, e)
                     End If
                 Next
-                IsRefreshGris = True
+                IsRefreshGrid = True
                 J63_01.Focus()
             ElseIf Status = "PDA101_J62_01" Then
                 Dim RowIndex1 As Integer = 0
