@@ -461,17 +461,17 @@ Public Class PDA101
         ' The value on entry is kept so LostFocus repeats the customer lookup only when the code
         ' has changed.
         J62_01o = J62_01.Text.Trim
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
     Private Sub J63_08_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J63_08.GotFocus
         Status = "PDA101_J63_08"
         J63_08o = J63_08.Text.Trim
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
     Private Sub J66_09_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J66_09.GotFocus
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
-    Private Sub Write(ByVal sender As Object)
+    Private Sub SetInputMethod(ByVal sender As Object)
         Try
             Select Case CType(sender, TextBox).Name
                 Case J62_01.Name, J62_02.Name, J66_09.Name

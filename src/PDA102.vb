@@ -246,24 +246,24 @@ Public Class PDA102
 
     Private Sub J63_08_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J63_08.GotFocus
         Status = "PDA102_J63_08"
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
     Private Sub J64_05_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J64_05.GotFocus
         Status = "PDA102_J64_05"
     End Sub
     Private Sub J63_22_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J63_22.GotFocus
         Status = "PDA102_J63_22"
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
     Private Sub J63_04_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J63_04.GotFocus
         Status = "PDA102_J63_04"
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
     Private Sub J63_02_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles J63_02.GotFocus
         Status = "PDA102_J63_02"
-        Write(sender)
+        SetInputMethod(sender)
     End Sub
-    Private Sub Write(ByVal sender As Object)
+    Private Sub SetInputMethod(ByVal sender As Object)
         Try
             ' Only the four text boxes switch to the input method named "全螢幕手寫". The category
             ' combo box keeps the current one. If anything fails, the panel is left as it was.
