@@ -290,20 +290,20 @@ Module DataModule
         'CrLf = 1 先換行 再印資料
         'CrLf = 2 印資料後再換行
         '##################################################################################
-        Dim Fsitename As String = "N" '是否Log
+        Dim J60_06 As String = "N" '是否Log
         ' String_ReturnCe logs its own failure through here: while J60_06 is being read, that log is skipped.
         Static readingJ60_06 As Boolean
         If readingJ60_06 Then Exit Sub
         readingJ60_06 = True
         Try
-            Fsitename = String_ReturnCe("select J60_06 from J60 where 1=1 ")
+            J60_06 = String_ReturnCe("select J60_06 from J60 where 1=1 ")
         Catch ex As Exception
-            Fsitename = "N"
+            J60_06 = "N"
         End Try
         readingJ60_06 = False
         ' Logs only when J60_06 is exactly "Y". If the read fails, String_ReturnCe returns "",
         ' which also turns logging off.
-        If Fsitename <> "Y" Then Exit Sub
+        If J60_06 <> "Y" Then Exit Sub
         '##################################################################################
         Dim sw As New StreamWriter("\Program Files\quameBex\cmartlog.txt", True, System.Text.Encoding.Unicode)
         Dim myuser As String = Form1.Text.Trim.Replace("使用者：", "").Trim & " "
