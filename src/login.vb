@@ -30,10 +30,10 @@ Public Class login
 
         Dim cmd1 As SqlCeCommand
         Dim ss As String
-        Dim errString As Integer = 0      '2：帳號名稱與密碼皆正確
+        Dim errCode As Integer = 0      '2：帳號名稱與密碼皆正確
         Try
             ' The account is looked up alone first, so a missing account is reported apart from a
-            ' wrong password. An empty result leaves errString at 0.
+            ' wrong password. An empty result leaves errCode at 0.
             ss = String_ReturnCe("select J61_01 from J61 where J61_01='" & TextBox1.Text.Trim.Replace("'", "''") & "' ")
 
             If ss <> "" Then
@@ -51,7 +51,7 @@ Public Class login
                     conn.Close()
                     Return 2
                 Else
-                    errString = 3
+                    errCode = 3
                     dr1.Close()
                     conn.Close()
                 End If
@@ -60,7 +60,7 @@ Public Class login
         Catch ex As Exception
             If conn IsNot Nothing Then conn.Close()
         End Try
-        If errString = 0 Then
+        If errCode = 0 Then
             MsgBox("帳號輸入錯誤!!", 0, Nothing)  ' 0：帳號輸入錯誤!!
             quameBex_log("帳號輸入錯誤", 0)
             Return 0
