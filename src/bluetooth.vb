@@ -79,7 +79,7 @@ Public Class bluetooth
     ''' 監控藍芽狀態
     ''' </summary>
     ''' <remarks></remarks>
-    Friend WithEvents bsp As New SystemState(CType(146, SystemProperty))
+    Friend WithEvents bsp As New SystemState(SystemProperty.BluetoothStatePowerOn)
     Enum RadioMode
         Connectable = 1
         Discoverable = 2

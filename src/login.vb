@@ -61,11 +61,11 @@ Public Class login
             If conn IsNot Nothing Then conn.Close()
         End Try
         If errCode = 0 Then
-            MsgBox("帳號輸入錯誤!!", 0, Nothing)  ' 0：帳號輸入錯誤!!
+            MsgBox("帳號輸入錯誤!!", MsgBoxStyle.OkOnly, Nothing)  ' 0：帳號輸入錯誤!!
             quameBex_log("帳號輸入錯誤", 0)
             Return 0
         Else
-            MsgBox("密碼輸入錯誤!!", 0, Nothing)  ' 3：密碼輸入錯誤!!
+            MsgBox("密碼輸入錯誤!!", MsgBoxStyle.OkOnly, Nothing)  ' 3：密碼輸入錯誤!!
             quameBex_log("密碼輸入錯誤", 0)
             Return 3
         End If
@@ -173,7 +173,7 @@ Public Class login
             Me.Enabled = True
             ProgressBar1.Visible = False
             ProgressBar1.Value = 1
-            MsgBox("連線失敗，請確認網路是否連線或主機IP、資料庫設定!!", 0, Nothing)
+            MsgBox("連線失敗，請確認網路是否連線或主機IP、資料庫設定!!", MsgBoxStyle.OkOnly, Nothing)
             quameBex_log("連線失敗，請確認網路是否連線或主機IP、資料庫設定", 0)
             Exit Sub
         End Try
@@ -223,7 +223,7 @@ Public Class login
 
             ProgressBar1.Visible = False
             Me.Enabled = True
-            MsgBox("帳號資料更新完成!!", 0, Nothing)
+            MsgBox("帳號資料更新完成!!", MsgBoxStyle.OkOnly, Nothing)
             msg1.Text = "帳號最近更新日期：" & String_ReturnCe("select convert(nvarchar,J60_03,111) from J60 where J60_00='1'")
             quameBex_log("帳號資料更新完成", 0)
             ' Forces PictureBox1_Paint to run again, which redraws the labels drawn on the
