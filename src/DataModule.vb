@@ -251,7 +251,6 @@ Module DataModule
                 If thisLabel.Enabled Then
 
                     thisLabel.Visible = False
-                    Dim locAdj As Point = targetPB.Location
                     Dim textBounds As Rectangle = thisLabel.Bounds
                     Dim brush As New SolidBrush(thisLabel.ForeColor)
 

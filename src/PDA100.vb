@@ -17,12 +17,10 @@ Public Class PDA100
             J60_02.Text = DataModule.String_ReturnCe("select J60_02 from J60 where 1=1 ")
             ' Style 111 formats the date as yyyy/mm/dd.
             J60_03.Text = DataModule.String_ReturnCe("select convert(nvarchar,J60_03,111) from J60 where 1=1 ")
-            Dim J60_04 As String = DataModule.String_ReturnCe("select J60_04 from J60 where 1=1 ")
             ' Only "Y" checks the box; an empty or any other value leaves it unchecked.
-            Me.J60_04.Checked = J60_04 = "Y"
+            Me.J60_04.Checked = DataModule.String_ReturnCe("select J60_04 from J60 where 1=1 ") = "Y"
             J60_05.Text = DataModule.String_ReturnCe("select J60_05 from J60 where 1=1 ")
-            Dim J60_06 As String = DataModule.String_ReturnCe("select J60_06 from J60 where 1=1 ")
-            Me.J60_06.Checked = J60_06 = "Y"
+            Me.J60_06.Checked = DataModule.String_ReturnCe("select J60_06 from J60 where 1=1 ") = "Y"
             J60_07.Text = DataModule.String_ReturnCe("select J60_07 from J60 where 1=1 ")
 
         Catch ex As Exception
@@ -47,10 +45,8 @@ Public Class PDA100
         MsgBox("存檔完成!!")
         J60_01.Text = DataModule.String_ReturnCe("select J60_01 from J60 where 1=1 ")
         J60_02.Text = DataModule.String_ReturnCe("select J60_02 from J60 where 1=1 ")
-        Dim J60_04 As String = DataModule.String_ReturnCe("select J60_04 from J60 where 1=1 ")
-        Me.J60_04.Checked = J60_04 = "Y"
-        Dim J60_06 As String = DataModule.String_ReturnCe("select J60_06 from J60 where 1=1 ")
-        Me.J60_06.Checked = J60_06 = "Y"
+        Me.J60_04.Checked = DataModule.String_ReturnCe("select J60_04 from J60 where 1=1 ") = "Y"
+        Me.J60_06.Checked = DataModule.String_ReturnCe("select J60_06 from J60 where 1=1 ") = "Y"
         J60_07.Text = DataModule.String_ReturnCe("select J60_07 from J60 where 1=1 ")
         Me.Close()
 

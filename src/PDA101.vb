@@ -619,7 +619,7 @@ Public Class PDA101
             ' The grid is disabled while the row is copied into the fields, so a second tap cannot
             ' interleave. Both paths enable it again.
             Grid1.Enabled = False
-            Dim m As Integer = CType(Grid1.CurrentRowIndex, Integer)
+            Dim m As Integer = Grid1.CurrentRowIndex
             Grid1.Select(m)
             ' "N" makes the next save update this existing line with its stored price instead of
             ' looking the price up again.
@@ -690,10 +690,8 @@ Public Class PDA101
             UploadJ66()
         Else
             '呼叫網路電話3G網路連結
-            Dim ii As Integer = 0
             Dim proc As System.Diagnostics.Process
             Dim Process As System.Diagnostics.ProcessStartInfo
-            ii = 0
             proc = New System.Diagnostics.Process
             Process = New System.Diagnostics.ProcessStartInfo
             ' The switch tool is run with /FM -OFF here and with /FM -ON after the upload,
@@ -842,7 +840,7 @@ Public Class PDA101
                         ' customer today, the next three lines get 4, 5 and 6.
                         sSQL = sSQL & " INSERT J35 (J35_01,J35_02,J35_03,J35_06,J35_09,J35_50,J35_52,J35_96,J35_97)" & _
                                " values ('" & rowS("J66_01").ToString.Trim.Replace("'", "''") & "'" & _
-                               ",'" & add_date.ToString.Trim & "'" & _
+                               ",'" & add_date & "'" & _
                                ",'" & rowS("J66_02").ToString.Trim.Replace("'", "''") & "'" & _
                                ",'" & (UserID.Text.Trim.Replace("'", "''")) & "'" & _
                                ",'" & rowS("J66_09").ToString.Trim.Replace("'", "''") & "'" & _

@@ -63,7 +63,7 @@ Public Class bluetooth
         Me.txtCount.Focus()
         Me.txtCount.SelectAll()
         Dim dwMode As RadioMode = RadioMode.PowerOff
-        Dim lResult As Integer = BthGetMode(dwMode)
+        BthGetMode(dwMode)
         ' Only Connectable shows as on. Discoverable shows as off.
         If dwMode = RadioMode.Connectable Then
             btnBlue.Text = "關閉"
@@ -210,7 +210,7 @@ Public Class bluetooth
                 Next
                 ' Label height grows with the row count: rows × 36 + 180, so 3 rows give 288. It
                 ' is worked out after the rows are built because the header needs it.
-                h1 = CInt(Math.Round(h1 * 36, 0)) + 180
+                h1 = h1 * 36 + 180
                 ' The header is put in slot 0 last but is still sent first, since sending walks
                 ' the array from index 0.
                 XaryStr(0) = "! 0 200 200 " & h1.ToString & " 1"
