@@ -691,16 +691,16 @@ Public Class PDA101
         Else
             '呼叫網路電話3G網路連結
             Dim proc As System.Diagnostics.Process
-            Dim Process As System.Diagnostics.ProcessStartInfo
+            Dim procInfo As System.Diagnostics.ProcessStartInfo
             proc = New System.Diagnostics.Process
-            Process = New System.Diagnostics.ProcessStartInfo
+            procInfo = New System.Diagnostics.ProcessStartInfo
             ' The switch tool is run with /FM -OFF here and with /FM -ON after the upload,
             ' matching the "啟動3G網路" and "關閉3G連線" messages. The 10 second sleep gives the link time
             ' to come up.
-            Process.Arguments = "/FM -OFF"
-            Process.FileName = "\Program Files\quameBex\CmdSwitch.exe"
+            procInfo.Arguments = "/FM -OFF"
+            procInfo.FileName = "\Program Files\quameBex\CmdSwitch.exe"
 
-            proc.StartInfo = Process
+            proc.StartInfo = procInfo
             proc.Start()
             Message.Text = "啟動3G網路.."
             Thread.Sleep(10000)
@@ -746,14 +746,14 @@ Public Class PDA101
             Message.Text = "關閉3G連線.."
 
             Dim proc2 As System.Diagnostics.Process
-            Dim Process2 As System.Diagnostics.ProcessStartInfo
+            Dim procInfo2 As System.Diagnostics.ProcessStartInfo
 
 
             proc2 = New System.Diagnostics.Process
-            Process2 = New System.Diagnostics.ProcessStartInfo
-            Process2.Arguments = "/FM -ON"
-            Process2.FileName = "\Program Files\quameBex\CmdSwitch.exe"
-            proc2.StartInfo = Process2
+            procInfo2 = New System.Diagnostics.ProcessStartInfo
+            procInfo2.Arguments = "/FM -ON"
+            procInfo2.FileName = "\Program Files\quameBex\CmdSwitch.exe"
+            proc2.StartInfo = procInfo2
             proc2.Start()
             Thread.Sleep(5000)
 
