@@ -89,22 +89,22 @@ Public Class PDA101
         tsP1.MappingName = "J63_02"
         ' Widths are fractions of the screen width. On a 240 pixel screen they are 140, 20, 20, 55
         ' and 95, 330 in all, so the grid scrolls sideways.
-        tsP1.Width = 0.5833333333333334 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
+        tsP1.Width = 140 / 240 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         tsP2.Format = ""
         tsP2.FormatInfo = Nothing
         tsP2.HeaderText = "數量"
         tsP2.MappingName = "J66_52"
-        tsP2.Width = 0.08333333333333333 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
+        tsP2.Width = 20 / 240 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         tsP3.Format = ""
         tsP3.FormatInfo = Nothing
         tsP3.HeaderText = "單位"
         tsP3.MappingName = "J63_12"
-        tsP3.Width = 0.08333333333333333 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
+        tsP3.Width = 20 / 240 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         tsP4.Format = ""
         tsP4.FormatInfo = Nothing
         tsP4.HeaderText = "單價"
         tsP4.MappingName = "J66_51"
-        tsP4.Width = 0.22916666666666666 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
+        tsP4.Width = 55 / 240 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         tsP5.Format = ""
         tsP5.FormatInfo = Nothing
         tsP5.HeaderText = "條碼"
@@ -121,7 +121,7 @@ Public Class PDA101
         tsP7.FormatInfo = Nothing
         tsP7.HeaderText = "備註"
         tsP7.MappingName = "J66_09"
-        tsP7.Width = 0.3958333333333333 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
+        tsP7.Width = 95 / 240 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         tb = New DataGridTableStyle
         ' The order added here sets the indexes used in Grid1_Click: 0 name, 1 quantity, 2 unit, 3
         ' price, 4 barcode, 5 product code, 6 remark.
