@@ -22,8 +22,8 @@ Public Partial Class BaseForm
         Catch ex As Exception
         End Try
         ' ShowDialog blocks Load until login closes.
-        Dim aa As New login
-        aa.ShowDialog()
+        Dim frmLogin As New login
+        frmLogin.ShowDialog()
         ' login closes only through 離開. Its BaseForm.Close() comes while this Load still runs, which
         ' Mono's Windows Forms ignores, so the program is ended here.
         Application.ExitThread()
